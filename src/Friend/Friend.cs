@@ -571,7 +571,8 @@ namespace Friend
                    MessageBoxButtons.OK,
                    MessageBoxIcon.Error);
 
-              this.Close();
+              // Closed once Load has returned: Mono cannot close an MDI child while Show is still creating it.
+              this.BeginInvoke(new MethodInvoker(this.Close));
             }
 
             var limitDate = dt.Subtract(dtToday);

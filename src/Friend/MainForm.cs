@@ -4,7 +4,6 @@ using System.Data.OleDb;
 using System.Diagnostics;
 using System.Drawing;
 using System.Windows.Forms;
-using JVData_Struct;
 using fenroza.Common;
 
 namespace Friend

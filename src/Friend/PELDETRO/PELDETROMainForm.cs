@@ -306,7 +306,7 @@ namespace Friend.PELDETRO
 				rtbData.Clear();
 
 				//初期処理
-				long iRet = axJVLink1.JVInit(Friend.Properties.Resources.SOFT_Sid);
+				long iRet = axJVLink1.JVInit(global::Friend.Properties.Resources.SOFT_Sid);
 				// -101 to -103 are the SID errors listed below. Any other nonzero code is reported
 				// as unexpected.
 				if (iRet != 0)
@@ -1424,7 +1424,7 @@ namespace Friend.PELDETRO
 						if (!checkBoxHassoTime.Checked)
 						{
 							//初期処理 これ重要
-							long iRet = axJVLink1.JVInit(Friend.Properties.Resources.SOFT_Sid);
+							long iRet = axJVLink1.JVInit(global::Friend.Properties.Resources.SOFT_Sid);
 							if (iRet != 0)
 							{
 								//メッセージ
@@ -1544,7 +1544,7 @@ namespace Friend.PELDETRO
 			if (bNonINIT)
 			{
 				//これ重要
-				iRet = axJVLink1.JVInit(Friend.Properties.Resources.SOFT_Sid);
+				iRet = axJVLink1.JVInit(global::Friend.Properties.Resources.SOFT_Sid);
 				if (iRet != 0)
 				{
 					//エラーメッセージ
