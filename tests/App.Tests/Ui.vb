@@ -1,0 +1,59 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>Answers the message boxes a UI action raises, so that it does not block a test.</summary>
+Public Module Ui
+    Public Function Answer(ByVal action As Action, ByVal ParamArray answers As DialogResult()) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim queue As New Queue(Of DialogResult)(answers)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub(s, e)
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                                           Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                           texts.Add(CStr(field.GetValue(f)))
+                                           f.DialogResult = If(queue.Count > 0, queue.Dequeue(), DialogResult.OK)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+            Pump()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    Public Sub Pump()
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+    End Sub
+
+    Public Sub Click(ByVal owner As Object, ByVal handler As String)
+        owner.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).Invoke(owner, New Object() {owner, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The main window over a new database holding two contacts and one category.</summary>
+    Public Function NewMainHome() As 通讯录.MainHome
+        IO.File.Delete(IO.Path.Combine(Application.StartupPath, "BralatiaTXDB.mdb"))
+        Dim db As New 通讯录.DB
+        Dim links As DataTable = db.DBList("Select * From LinkMan")
+        links.Rows.Add(1, Nothing, "张三", "010-12345678", "zhang@example.com", "北京")
+        links.Rows.Add(2, Nothing, "李四", "021-87654321", "li@example.com", "上海")
+        db.OleDbUpDate(links, "LinkMan", "Select * From LinkMan")
+        Dim fl As DataTable = db.DBList("Select * From LinkFL")
+        fl.Rows.Add(1, "同事", "公司")
+        db.OleDbUpDate(fl, "LinkFL", "Select * From LinkFL")
+        Dim main As New 通讯录.MainHome
+        main.Show()
+        Pump()
+        Return main
+    End Function
+End Module
