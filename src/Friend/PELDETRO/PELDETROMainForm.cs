@@ -1484,7 +1484,7 @@ namespace Friend.PELDETRO
 															+ "]開催月日[" + MonthDay
 															+ "]\r\n...のデータは取得できませんでした。\r\n対象レースが無い可能性があります\r\n";
 										rtbData.ScrollToCaret();
-										f.Dispose();
+										// f stays undisposed: Mono's RichTextBox keeps drawing the selected text with it.
 									}
 
 									rtbData.AppendText(strKey + "\r\n");
@@ -1787,7 +1787,7 @@ namespace Friend.PELDETRO
 								rtbData.SelectionFont = f;
 								rtbData.SelectedText = "\r\nパソコンの日付設定がおかしいようです。\r\nパソコンの日付を修正をしてから再実行してください\r\n";
 								rtbData.ScrollToCaret();
-								f.Dispose();
+								// f stays undisposed: Mono's RichTextBox keeps drawing the selected text with it.
 								// Returning false here skips the DataAdapter update, so none of
 								// the RA rows merged into m_dsRace in this run reach the database.
 								return false;
