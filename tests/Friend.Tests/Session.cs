@@ -27,9 +27,13 @@ namespace FriendTests
         public readonly DataSet DS;
         public readonly List<string> Messages;
 
-        public Session(params string[] seedSql)
+        public Session(params string[] seedSql) : this(true, seedSql)
         {
-            File.Delete(Db);
+        }
+
+        public Session(bool newDatabase, params string[] seedSql)
+        {
+            if (newDatabase) File.Delete(Db);
             Settings.Default.OtameshiM = false;
             ClickedDLedRaces.m_table.Clear();
             Login = new LoginForm();

@@ -138,5 +138,46 @@ namespace FriendTests
                 Assert.Equal(0, ElectionRaces.m_table.Rows.Count);
             }
         }
+
+        [Fact]
+        public void StoredPicksStayUntilTheRaceIsDownloadedAgainAndAreSavedAtExitThenPurgedAfterFourDays()
+        {
+            var s = new Session(T25("1", "05", Day), Odds("05", 1));
+            var viewer = s.OpenViewer();
+            var tree = Ui.Get<TreeView>(viewer, "treeView1");
+            var rank = Ui.Get<TextBox>(viewer, "textBox_F0");
+            AddPicks(s.DS, Day, "東京", 1, "0");
+            var picks = s.DS.Tables["T_Friend"].Rows[0];
+
+            Ui.Answer(() => tree.SelectedNode = Race(viewer, 0, "東京[05]", "01Ｒ"));
+            Assert.Equal("A", rank.Text);
+
+            picks["F00"] = "B";
+            var races = new CheckedListBox();
+            races.Items.Add("1", true);
+            ClickedDLedRaces.AddData(new Dictionary<int, string> { { 0, Day.ToString("yyyyMMdd") + "050503" } }, new List<int> { 0 }, races);
+            System.Threading.Thread.Sleep(1100);
+            tree.SelectedNode = null;
+            Ui.Answer(() => tree.SelectedNode = Race(viewer, 0, "東京[05]", "01Ｒ"));
+            Assert.Equal("B", rank.Text);
+
+            picks["F00"] = "C";
+            tree.SelectedNode = null;
+            Ui.Answer(() => tree.SelectedNode = Race(viewer, 0, "東京[05]", "01Ｒ"));
+            Assert.Equal("B", rank.Text);
+
+            Assert.Empty(Ui.Answer(() => Ui.Click(s.Main, "appCloseToolStripMenuItem_Click")));
+            Assert.True(s.Login.IsDisposed);
+            using (var again = new Session(false))
+            {
+                var stored = again.Query("SELECT レース年月日, レース番号, F00 FROM T02_ER");
+                Assert.Equal(new[] { Day.ToString("yyyyMMdd") + "05 01 B" }, stored.Rows.Cast<DataRow>().Select(r => string.Join(" ", r.ItemArray)));
+                again.Exec("UPDATE T02_ER SET 選出年月日時分秒 = '" + DateTime.Now.AddDays(-4).ToString("yyyy-MM-dd HH:mm:ss") + "'");
+            }
+            new Session(false).Dispose();
+            var left = new DataSet();
+            new OleDbDataAdapter("SELECT * FROM T02_ER", new OleDbConnection("Data Source=" + Session.Db)).Fill(left, "er");
+            Assert.Equal(0, left.Tables["er"].Rows.Count);
+        }
     }
 }
