@@ -13,8 +13,8 @@ Namespace 通讯录
 
         ''' <summary>联系人分类（LinkFL）</summary>
         Public Sub LoadLinFl()
-            LstFL.DataSource = DB.DBList("Select * From LinkFL")
             LstFL.DisplayMember = "FLName"
+            LstFL.DataSource = DB.DBList("Select * From LinkFL")
         End Sub
 
         Private Sub LoadLinkMan()

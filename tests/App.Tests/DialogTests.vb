@@ -2,7 +2,7 @@ Public Class DialogTests
     <Fact>
     Public Sub MainWindowListsCategoriesAndContactsAndChoosingOneSetsItsId()
         Dim main = NewMainHome()
-        Assert.Equal("同事", CType(main.LstFL.Items(0), DataRowView)("FLName"))
+        Assert.Equal("同事", main.LstFL.GetItemText(main.LstFL.Items(0)))
         Assert.Equal(New String() {"张三", "李四"}, main.LvLink.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
         main.LvLink.Items(1).Selected = True
         Assert.Equal("2", main.LinkIdST)
