@@ -22,9 +22,7 @@ Public Class DialogTests
     <Fact>
     Public Sub SettingsAddSaveAndDeleteACategoryAndTheMainWindowFollows()
         Dim main = NewMainHome()
-        Dim dlg As New 通讯录.LinkFLSet With {.MT = main}
-        dlg.Show()
-        Pump()
+        Dim dlg = OpenSettings(main)
         Click(dlg, "Button1_Click")
         Dim rows = CType(dlg.DataGrid1.DataSource, DataView).Table.Rows
         Assert.Equal(2L, CLng(rows(1)("FLId")))
@@ -47,9 +45,7 @@ Public Class DialogTests
     <Fact>
     Public Sub ClosingSettingsWithoutSavingKeepsTheDatabase()
         Dim main = NewMainHome()
-        Dim dlg As New 通讯录.LinkFLSet With {.MT = main}
-        dlg.Show()
-        Pump()
+        Dim dlg = OpenSettings(main)
         Click(dlg, "Button1_Click")
         Answer(Sub() dlg.Close(), DialogResult.No)
         Assert.True(dlg.IsDisposed)
@@ -60,9 +56,7 @@ Public Class DialogTests
     <Fact>
     Public Sub PasswordChangeNeedsTheSamePasswordTwice()
         Dim main = NewMainHome()
-        Dim dlg As New 通讯录.LinkFLSet With {.MT = main}
-        dlg.Show()
-        Pump()
+        Dim dlg = OpenSettings(main)
         Assert.Equal("admin", dlg.UsNoSt.Text)
         dlg.PassST.Text = "secret"
         dlg.RePassST.Text = "other"
@@ -88,15 +82,17 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub PrintShowsTheChosenContact()
+    Public Sub PrintFromTheMainWindowShowsTheChosenContact()
         Dim main = NewMainHome()
         main.LvLink.Items(1).Selected = True
-        Dim dlg As New 通讯录.PrintLinkInfo With {.MT = main}
-        dlg.Show()
-        Pump()
-        Assert.Contains("LinkName: 李四", dlg.CRP.Text)
-        Assert.DoesNotContain("张三", dlg.CRP.Text)
-        dlg.Close()
+        Dim report As String = Nothing
+        OnDialog(Of 通讯录.PrintLinkInfo)(Sub() Click(main, "MnuPrint_Click"), Sub(dlg)
+                                                                                 report = dlg.CRP.Text
+                                                                                 dlg.Close()
+                                                                             End Sub)
+        Assert.Contains("LinkName: 李四", report)
+        Assert.Contains("Tel: 021-87654321", report)
+        Assert.DoesNotContain("张三", report)
         main.Close()
     End Sub
 End Class

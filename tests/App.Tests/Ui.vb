@@ -29,6 +29,29 @@ Public Module Ui
         Return texts
     End Function
 
+    ''' <summary>Runs act on the dialog of type T once open shows it.</summary>
+    Public Sub OnDialog(Of T As Form)(ByVal open As Action, ByVal act As Action(Of T))
+        Dim done As Boolean = False
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub(s, e)
+                                   For Each f As Form In Application.OpenForms
+                                       If Not done AndAlso TypeOf f Is T AndAlso f.Visible Then
+                                           done = True
+                                           act(CType(f, T))
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            open()
+            Pump()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+    End Sub
+
     Public Sub Pump()
         For i As Integer = 1 To 20
             Application.DoEvents()
@@ -55,5 +78,13 @@ Public Module Ui
         main.Show()
         Pump()
         Return main
+    End Function
+
+    ''' <summary>设置, opened by the main window's way: MT is the main window.</summary>
+    Public Function OpenSettings(ByVal main As 通讯录.MainHome) As 通讯录.LinkFLSet
+        Dim dlg As New 通讯录.LinkFLSet With {.MT = main}
+        dlg.Show()
+        Pump()
+        Return dlg
     End Function
 End Module
