@@ -25,7 +25,7 @@ namespace AxJVDTLabLib
         /// <summary>Time stamp (yyyyMMddHHmmss) of the file being read.</summary>
         public string m_CurrentFileTimeStamp { get; private set; }
 
-        public string DataFolder
+        private string DataFolder
         {
             get
             {

@@ -7,44 +7,38 @@ Public Module Ui
     Public Function Answer(ByVal action As Action, ByVal ParamArray answers As DialogResult()) As List(Of String)
         Dim texts As New List(Of String)
         Dim queue As New Queue(Of DialogResult)(answers)
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub(s, e)
-                                   For Each f As Form In Application.OpenForms
-                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                                           Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                           texts.Add(CStr(field.GetValue(f)))
-                                           f.DialogResult = If(queue.Count > 0, queue.Dequeue(), DialogResult.OK)
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        Try
-            action()
-            Pump()
-        Finally
-            timer.Stop()
-            timer.Dispose()
-        End Try
+        WhileShown(Of Form)(action, Function(f)
+                                        If f.GetType().Name <> "MessageBoxForm" Then Return False
+                                        Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                        texts.Add(CStr(field.GetValue(f)))
+                                        f.DialogResult = If(queue.Count > 0, queue.Dequeue(), DialogResult.OK)
+                                        Return True
+                                    End Function)
         Return texts
     End Function
 
     ''' <summary>Runs act on the dialog of type T once open shows it.</summary>
     Public Sub OnDialog(Of T As Form)(ByVal open As Action, ByVal act As Action(Of T))
         Dim done As Boolean = False
+        WhileShown(Of T)(open, Function(f)
+                                   If done Then Return False
+                                   done = True
+                                   act(f)
+                                   Return True
+                               End Function)
+    End Sub
+
+    ''' <summary>Runs action while a timer hands each shown form of type T to handle.</summary>
+    Private Sub WhileShown(Of T As Form)(ByVal action As Action, ByVal handle As Func(Of T, Boolean))
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub(s, e)
                                    For Each f As Form In Application.OpenForms
-                                       If Not done AndAlso TypeOf f Is T AndAlso f.Visible Then
-                                           done = True
-                                           act(CType(f, T))
-                                           Exit For
-                                       End If
+                                       If TypeOf f Is T AndAlso f.Visible AndAlso handle(CType(f, T)) Then Exit For
                                    Next
                                End Sub
         timer.Start()
         Try
-            open()
+            action()
             Pump()
         Finally
             timer.Stop()

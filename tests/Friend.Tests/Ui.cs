@@ -12,29 +12,14 @@ namespace FriendTests
         {
             var texts = new List<string>();
             var queue = new Queue<DialogResult>(answers);
-            var timer = new Timer { Interval = 50 };
-            timer.Tick += (s, e) =>
+            WhileShown<Form>(action, f =>
             {
-                foreach (Form f in Application.OpenForms)
-                {
-                    if (f.GetType().Name != "MessageBoxForm" || !f.Visible) continue;
-                    var field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
-                    texts.Add(f.Text + "|" + field.GetValue(f));
-                    f.DialogResult = queue.Count > 0 ? queue.Dequeue() : DialogResult.OK;
-                    break;
-                }
-            };
-            timer.Start();
-            try
-            {
-                action();
-                Pump();
-            }
-            finally
-            {
-                timer.Stop();
-                timer.Dispose();
-            }
+                if (f.GetType().Name != "MessageBoxForm") return false;
+                var field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
+                texts.Add(f.Text + "|" + field.GetValue(f));
+                f.DialogResult = queue.Count > 0 ? queue.Dequeue() : DialogResult.OK;
+                return true;
+            });
             return texts;
         }
 
@@ -42,21 +27,30 @@ namespace FriendTests
         public static void OnDialog<T>(Action open, Action<T> act) where T : Form
         {
             bool done = false;
+            WhileShown<T>(open, f =>
+            {
+                if (done) return false;
+                done = true;
+                act(f);
+                return true;
+            });
+        }
+
+        /// <summary>Runs action while a timer hands each shown form of type T to handle.</summary>
+        static void WhileShown<T>(Action action, Func<T, bool> handle) where T : Form
+        {
             var timer = new Timer { Interval = 50 };
             timer.Tick += (s, e) =>
             {
                 foreach (Form f in Application.OpenForms)
                 {
-                    if (done || !(f is T) || !f.Visible) continue;
-                    done = true;
-                    act((T)f);
-                    break;
+                    if (f is T && f.Visible && handle((T)f)) break;
                 }
             };
             timer.Start();
             try
             {
-                open();
+                action();
                 Pump();
             }
             finally
