@@ -682,6 +682,7 @@ namespace Friend
     {
         PELDETROMainForm dlg = new PELDETROMainForm(m_cn, ref m_MainFormDS);
         dlg.ShowDialog();
+        dlg.Dispose();
 
         //スケジュール再描画
         GetSchedule();
@@ -924,9 +925,9 @@ namespace Friend
             string filter = string.Empty;
             DataRow[] dr = null;
 
-            // The date goes into a DataTable #...# literal using the current culture's short date.
+            // The date goes into a DataTable #...# literal, which is read in the invariant culture.
             // The race number is passed through int.Parse, so "05" is matched as '5'.
-            filter = "年月日=#" + dt.ToString("d") + "# and 催地 ='" + RacetrackName + "' and R='" + int.Parse(RaceNum) + "'";
+            filter = "年月日=#" + dt.ToString("d", System.Globalization.CultureInfo.InvariantCulture) + "# and 催地 ='" + RacetrackName + "' and R='" + int.Parse(RaceNum) + "'";
             dr = m_MainFormDS.Tables["T_Friend"].Select(filter);
 
             if (dr.Length > 0)

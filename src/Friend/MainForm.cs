@@ -255,10 +255,9 @@ namespace Friend
         private void toolStripMenuItem_00_Click(object sender, EventArgs e)
         {
             string url = Properties.Settings.Default.Site0_URL;
-            if (!string.IsNullOrEmpty(url))
+            // An address made only of spaces counts as unset, as an empty one does.
+            if (!string.IsNullOrWhiteSpace(url))
             {
-                // The address is trimmed only after the empty check, so a value made only of
-                // spaces passes the check and is handed to Process.Start as an empty string.
                 System.Diagnostics.Process.Start(url.Trim());
             }
         }
@@ -266,7 +265,7 @@ namespace Friend
         private void toolStripMenuItem_01_Click(object sender, EventArgs e)
         {
             string url = Properties.Settings.Default.Site1_URL;
-            if (!string.IsNullOrEmpty(url))
+            if (!string.IsNullOrWhiteSpace(url))
             {
                 System.Diagnostics.Process.Start(url.Trim());
             }
@@ -275,7 +274,7 @@ namespace Friend
         private void toolStripMenuItem_02_Click(object sender, EventArgs e)
         {
             string url = Properties.Settings.Default.Site2_URL;
-            if (!string.IsNullOrEmpty(url))
+            if (!string.IsNullOrWhiteSpace(url))
             {
                 System.Diagnostics.Process.Start(url.Trim());
             }
@@ -284,7 +283,7 @@ namespace Friend
         private void toolStripMenuItem_03_Click(object sender, EventArgs e)
         {
             string url = Properties.Settings.Default.Site3_URL;
-            if (!string.IsNullOrEmpty(url))
+            if (!string.IsNullOrWhiteSpace(url))
             {
                 System.Diagnostics.Process.Start(url.Trim());
             }
@@ -294,8 +293,8 @@ namespace Friend
         {
             string url = Properties.Settings.Default.Site4_URL;
             // Only this fifth site also treats the text "0" as an unset address, and does not open
-            // it; the other four check only for null or empty.
-            if (!string.IsNullOrEmpty(url) && url != "0")
+            // it; the other four check only for null, empty or spaces.
+            if (!string.IsNullOrWhiteSpace(url) && url != "0")
             {
                 System.Diagnostics.Process.Start(url.Trim());
             }

@@ -9,6 +9,7 @@ using FriendApp::Friend;
 using FriendApp::Friend.Common;
 using FriendApp::Friend.Properties;
 using FriendApp::System.Data.OleDb;
+using FriendApp::fenroza.Common;
 
 namespace FriendTests
 {
@@ -120,6 +121,14 @@ namespace FriendTests
                 Assert.Equal("選出されました！", Ui.Get<RichTextBox>(viewer, "richTextBox1").Text);
                 Assert.Equal(Day.ToString("yyyy年 MM月 dd日") + " 東京 02Ｒ", Ui.Get<Label>(viewer, "labelRaceNumber").Text);
             }
+        }
+
+        [Fact]
+        public void LetterChecksRejectAnEmptyInput()
+        {
+            var check = new Validation();
+            Assert.False(check.IsLetter(""));
+            Assert.False(check.IsLetterOrOptionstr("", "-"));
         }
 
         [Fact]

@@ -179,13 +179,13 @@ namespace Friend.Common
                         functionReturnValue = -1;
                     }
                     // 既に処理中のデータが新規取得か差分かに関わる
-                    if (DateTime.TryParse(rowsKisei[0]["選出年月日時分秒"].ToString(), out dateKiseiD) == false)
+                    else if (DateTime.TryParse(rowsKisei[0]["選出年月日時分秒"].ToString(), out dateKiseiD) == false)
                     {
                         functionReturnValue = -1;
                     }
                     //取得済みデータの選出年月日時分秒より取得した出目のレース年月日とレース番号の選出年月日時分秒が
                     //新しい場合は取込開始
-                    if (dateKiseiD_DownLoadDate >= dateKiseiD)
+                    else if (dateKiseiD_DownLoadDate >= dateKiseiD)
                     {
                         rowsKisei[0]["レース年月日"] = strRaceYMD;
                         rowsKisei[0]["レース番号"] = strRaceNumber;

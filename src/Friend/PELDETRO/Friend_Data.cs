@@ -73,6 +73,7 @@ namespace Friend.PELDETRO
             string url = string.Empty;
             string strCopy = string.Empty;
             int i = 0;
+            WebResponse res = null;
 
             StopWatcher sww = new StopWatcher();
 
@@ -93,7 +94,7 @@ namespace Friend.PELDETRO
                 //サーバーからの応答を10秒でタイムアウトさせる
                 req.Timeout = 10000;
                 //FTPサーバーから応答を取得
-                WebResponse res = req.GetResponse();
+                res = req.GetResponse();
                 //応答ストリームを取得
                 Stream resStrm = res.GetResponseStream();
                 // The stopwatch times three sections: connecting, downloading and parsing, and
@@ -224,6 +225,12 @@ namespace Friend.PELDETRO
                 // on to the next source.
                 functionReturnValue = false;
             }
+            finally
+            {
+                // 応答とそのストリームを閉じる
+                if (res != null)
+                    res.Close();
+            }
             // This also closes the open timing section when an exception skipped the normal end.
             sww.StopwatchEnd();
 
@@ -240,6 +247,7 @@ namespace Friend.PELDETRO
             string url = string.Empty;
             string strCopy = string.Empty;
             int i = 0;
+            WebResponse res = null;
 
             //マウスポインターを変更
             Cursor.Current = Cursors.WaitCursor;
@@ -257,7 +265,7 @@ namespace Friend.PELDETRO
                 //サーバーからの応答を10秒でタイムアウトさせる
                 req.Timeout = 10000;
                 //FTPサーバーから応答を取得
-                WebResponse res = req.GetResponse();
+                res = req.GetResponse();
                 //応答ストリームを取得
                 Stream resStrm = res.GetResponseStream();
                 //受信バッファ
@@ -361,6 +369,12 @@ namespace Friend.PELDETRO
             {
                 functionReturnValue = false;
             }
+            finally
+            {
+                // 応答とそのストリームを閉じる
+                if (res != null)
+                    res.Close();
+            }
 
             // カーソルを元に戻す
             Cursor.Current = Cursors.Default;
@@ -375,6 +389,7 @@ namespace Friend.PELDETRO
             string url = string.Empty;
             string strCopy = string.Empty;
             int i = 0;
+            WebResponse res = null;
 
             //マウスポインターを変更
             Cursor.Current = Cursors.WaitCursor;
@@ -392,7 +407,7 @@ namespace Friend.PELDETRO
                 //サーバーからの応答を10秒でタイムアウトさせる
                 req.Timeout = 10000;
                 //FTPサーバーから応答を取得
-                WebResponse res = req.GetResponse();
+                res = req.GetResponse();
                 //応答ストリームを取得
                 Stream resStrm = res.GetResponseStream();
                 //受信バッファ
@@ -495,6 +510,12 @@ namespace Friend.PELDETRO
             {
                 functionReturnValue = false;
             }
+            finally
+            {
+                // 応答とそのストリームを閉じる
+                if (res != null)
+                    res.Close();
+            }
 
             // カーソルを元に戻す
             Cursor.Current = Cursors.Default;
@@ -529,8 +550,7 @@ namespace Friend.PELDETRO
                         // keeps its line break.
                         m = m.NextMatch();
                         // If the text ends while a quote is still open, this throws. The catch
-                        // then logs the error, shows a message and returns the records parsed so
-                        // far.
+                        // then logs the error, shows a message and rethrows, so the source fails.
                         if (!m.Success)
                             throw new ApplicationException("不正なCSV");
                         //改行を復元しつつ、残りの行を取得
@@ -576,9 +596,10 @@ namespace Friend.PELDETRO
                     logwr.WriteLogFileSysError(string.Format("M1kk_M2cu.cs:[CsvTextToArrayList関数]{0}{1}",
                                                              System.Environment.NewLine, e.ToString()));
                 }                
-                // No exception leaves this method: after the message the partial result is
-                // returned.
+                // After the message the exception is rethrown, so a partial result is never
+                // taken as the whole file.
                 MessageBox.Show(e.Message);
+                throw;
             }
             //全体
             return result;

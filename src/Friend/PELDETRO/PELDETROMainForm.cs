@@ -381,27 +381,15 @@ namespace Friend.PELDETRO
 					_iUpdateCount = 0;
 					_iInsertCount = 0;
 
-					// Records are read only when JVOpen reports no files to download. Otherwise
-					// the stream is closed without reading, and no schedule rows change in this
-					// run.
-					if (iCount == 0)
-					{
-						JVReading(strFromDate);
+					// Records are read whether or not JVOpen reports files to download: while
+					// JV-Link downloads them, JVReading waits on JVRead's -3.
+					JVReading(strFromDate);
 
-						//後処理
-						JVClosing();
+					//後処理
+					JVClosing();
 
-						//DataSetアップデート
-						UpdateDataSet();
-					}
-					else
-					{
-						//後処理
-						JVClosing();
-
-						lngRecCount = 0;
-						Application.DoEvents();
-					}
+					//DataSetアップデート
+					UpdateDataSet();
 				}
 
 				//ファンファーレ情報
@@ -421,7 +409,7 @@ namespace Friend.PELDETRO
 				//代替開催データは週スケ受信していないと作成できない
 				//レース詳細でクリアしているので、週スケ単独では動かさない
 				int iInsertCount = 0;
-				if (bRtn)
+				if (bRtn && m_dsRace != null)
 				{
 					DataView dv = m_dsRace.Tables["T02_Race"].DefaultView;
 					// ToTable with distinct=true gives one row per meeting day (year, date, track,
@@ -710,6 +698,11 @@ namespace Friend.PELDETRO
 						rtbData.ScrollToCaret();
 
 						lngRecCount = 0;
+					}
+					//ダウンロード中
+					else if (j == -3)
+					{
+						continue;
 					}
 					else
 					{
@@ -1135,7 +1128,8 @@ namespace Friend.PELDETRO
 					}
 
 					//更新件数
-					_iUpdateCount++;
+					if (rows[i].RowState == DataRowState.Modified)
+						_iUpdateCount++;
 				}
 				//不存在時 追加
 				else
@@ -1526,6 +1520,8 @@ namespace Friend.PELDETRO
 					log.WriteLogFileSysError("PELDETROMainForm.cs:[_buttonDataGet_Click関数]" + Environment.NewLine + ex.ToString());
 				}
 				MessageBox.Show(ex.Message);
+				this.Cursor = Cursors.Default;
+				SetControlEnabledStatus(true);
 			}
 		}
 
@@ -1715,9 +1711,10 @@ namespace Friend.PELDETRO
 							if (iCounter == 0)
 							{
 								// strFrom keeps the date (yyyyMMdd) of the first RA record read,
-								// and strTo is overwritten by every later record, so it ends up
-								// holding the date of the last one.
+								// and strTo starts from it and is overwritten by every later
+								// record, so it ends up holding the date of the last one.
 								strFrom = JV_RA.id.Year + JV_RA.id.MonthDay;
+								strTo = strFrom;
 							}
 							else
 							{
@@ -1821,6 +1818,8 @@ namespace Friend.PELDETRO
 								//Del
 								axJVLink1.JVFiledelete(strBuff);
 								break;
+							default:
+								return (false);
 						}
 					}
 					else

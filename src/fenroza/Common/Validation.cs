@@ -66,10 +66,9 @@ namespace fenroza.Common
         {
             //全角か半角か判断
             int cntAge = Encoding.GetEncoding("Shift_JIS").GetByteCount(strTarget);
-            // A single half-width character is one byte in Shift_JIS. Longer strings and
-            // full-width characters are therefore rejected. The input must not be empty, because
-            // index 0 is read below.
-            if (cntAge > 1)
+            // A single half-width character is one byte in Shift_JIS. Empty and longer strings and
+            // full-width characters are therefore rejected.
+            if (cntAge != 1)
                 return false;
             //アルファベット判定
             if (Char.IsLetter(strTarget, 0))
@@ -82,9 +81,9 @@ namespace fenroza.Common
             bool outBool=false;
             //全角か半角か判断
             int cntAge = Encoding.GetEncoding("Shift_JIS").GetByteCount(strTarget);
-            // The option is compared only when the input is longer than one byte, so a one-byte
-            // option is checked as a letter instead.
-            if (cntAge > 1)
+            // The option is compared first; an input that is not it passes only as one half-width
+            // letter.
+            if (cntAge != 1 || strTarget == strOption)
             {
                 if (strTarget == strOption)
                 {
