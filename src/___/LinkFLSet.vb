@@ -94,6 +94,10 @@ Namespace 通讯录
                 MsgBox("密码确认有误。")
                 Exit Sub
             End If
+            If UsDt.Rows.Count = 0 Then
+                MsgBox("用户信息修改失败！", 48)
+                Exit Sub
+            End If
             UsDt.Rows(0).Item("UserName") = UsNameST.Text
             UsDt.Rows(0).Item("Pass") = PassST.Text
             Dim Pnub As String = MT.DB.OleDbUpDate(UsDt, "Users", "Select * From Users")
