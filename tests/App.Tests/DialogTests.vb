@@ -11,7 +11,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub AboutClosesOnAClickOnThePictureOrTheForm()
-        For Each handler In New String() {"PictureBox1_Click", "About_Load"}
+        For Each handler In New String() {"PictureBox1_Click", "About_Click"}
             Dim about As New 通讯录.About
             about.Show()
             Click(about, handler)
