@@ -960,7 +960,7 @@ namespace Friend
                     iCheckResult = global::Friend.Common.ElectionRaces.CheckData_Nothing2DataSet(strTreeViewFullPath, dr[0], ref drResult);
 
                     //手動モードでクリップボードにデータがあればそれ使用
-                    if (iCheckResult == ConstantDefine.CONST_9)
+                    if (iCheckResult == ConstantDefine.USE_EXISTING_ROW)
                     {
                         drCopy = drResult;
                     }

@@ -6,6 +6,6 @@ namespace Friend.Common
     public static class ConstantDefine
     {
         // ElectionRaces.CheckData_Nothing2DataSet: 差分更新無し（既存の出目を使う）
-        public const int CONST_9 = 9;
+        public const int USE_EXISTING_ROW = 9;
     }
 }

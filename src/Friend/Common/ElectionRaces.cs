@@ -212,7 +212,7 @@ namespace Friend.Common
                         ElectionRow = rowsKisei[0];
                         // The unchanged existing row is passed back to the caller through
                         // ElectionRow.
-                        functionReturnValue = 9;
+                        functionReturnValue = ConstantDefine.USE_EXISTING_ROW;
                     }
                 }
             }
