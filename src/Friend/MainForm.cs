@@ -163,8 +163,6 @@ namespace Friend
             //GetOleDbSchemaTable()を使用する用件として
             //DataReaderも使用し、ＤＢ上のテーブルを列挙しリストアップ
 
-            int tableFlg = 9;
-
             try
             {
                 //テーブルを列挙
@@ -178,13 +176,8 @@ namespace Friend
 
                     // Table names are compared ignoring case, so "t_m1kk" in the schema still
                     // counts as a match for "T_m1kk".
-                    if (string.Equals(table_name, tableName, StringComparison.OrdinalIgnoreCase))
-                    {
-                        tableFlg = 0;
-                    }
-
                     //テーブルが見つかったら終了
-                    if (tableFlg == 0)
+                    if (string.Equals(table_name, tableName, StringComparison.OrdinalIgnoreCase))
                     {
                         return 0;
                     }

@@ -71,7 +71,6 @@ namespace Friend.PELDETRO
         {
             bool functionReturnValue = true;
             string url = string.Empty;
-            string strCopy = string.Empty;
             int i = 0;
             WebResponse res = null;
 
@@ -147,7 +146,6 @@ namespace Friend.PELDETRO
                                             + dataCsvs[i][1].ToString().Replace("'", "''")
                                             + "' and R = '"
                                             + dataCsvs[i][2].ToString().Replace("'", "''") + "'";
-                            strCopy = wkStr;
                             dataRows = dataset.Tables["T_Friend"].Select(wkStr);
 
                             // Exactly one match updates that row and no match adds a new row. Two
@@ -245,7 +243,6 @@ namespace Friend.PELDETRO
         {
             bool functionReturnValue = true;
             string url = string.Empty;
-            string strCopy = string.Empty;
             int i = 0;
             WebResponse res = null;
 
@@ -299,7 +296,6 @@ namespace Friend.PELDETRO
                                             + dataCsvs[i][1].ToString().Replace("'", "''")
                                             + "' and R = '"
                                             + dataCsvs[i][2].ToString().Replace("'", "''") + "'";
-                            strCopy = wkStr;
                             dataRows = dataset.Tables["T_Friend"].Select(wkStr);
 
                             if (dataRows.Length == 1)
@@ -387,7 +383,6 @@ namespace Friend.PELDETRO
         {
             bool functionReturnValue = true;
             string url = string.Empty;
-            string strCopy = string.Empty;
             int i = 0;
             WebResponse res = null;
 
@@ -440,7 +435,6 @@ namespace Friend.PELDETRO
                                             + dataCsvs[i][1].ToString().Replace("'", "''")
                                             + "' and R = '"
                                             + dataCsvs[i][2].ToString().Replace("'", "''") + "'";
-                            strCopy = wkStr;
                             dataRows = dataset.Tables["T_Friend"].Select(wkStr);
 
                             if (dataRows.Length == 1)

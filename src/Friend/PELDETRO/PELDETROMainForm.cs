@@ -314,7 +314,7 @@ namespace Friend.PELDETRO
 					//エラーメッセージ
 					this.Cursor = Cursors.Default;
 					//JVLink独自のエラーメッセージ
-					switch ((int)iRet)
+					switch (iRet)
 					{
 						case -101:
 							strErrorMsg = "SIDが設定されていない";
@@ -354,7 +354,7 @@ namespace Friend.PELDETRO
 					//エラーメッセージ
 					this.Cursor = Cursors.Default;
 					//JVLink単体のエラーメッセージ
-					switch ((int)iRet)
+					switch (iRet)
 					{
 						case -501:
 							MessageBox.Show("セットアップ処理においてCD-ROMが無効");
@@ -1702,10 +1702,7 @@ namespace Friend.PELDETRO
 							}
 
 							//一時変更
-							if (!bRcodSet)
-							{
-								bRcodSet = true;
-							}
+							bRcodSet = true;
 
 							//文字列取得
 							if (iCounter == 0)
