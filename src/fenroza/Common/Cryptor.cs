@@ -69,13 +69,13 @@ namespace fenroza.Common
 
                     System.IO.MemoryStream ms = new System.IO.MemoryStream();
                     ICryptoTransform encTransform = des.CreateEncryptor();
-                    CryptoStream decStream = new CryptoStream(ms, encTransform, CryptoStreamMode.Write);
+                    CryptoStream encStream = new CryptoStream(ms, encTransform, CryptoStreamMode.Write);
 
-                    decStream.Write(bufStr, 0, bufStr.Length);
-                    decStream.FlushFinalBlock();
+                    encStream.Write(bufStr, 0, bufStr.Length);
+                    encStream.FlushFinalBlock();
 
                     Byte[] bufRes = ms.ToArray();
-                    decStream.Close();
+                    encStream.Close();
                     ms.Close();
 
                     strRes = System.Convert.ToBase64String(bufRes);                    

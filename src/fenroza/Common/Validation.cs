@@ -65,10 +65,10 @@ namespace fenroza.Common
         public bool IsLetter(string strTarget) 
         {
             //全角か半角か判断
-            int cntAge = Encoding.GetEncoding("Shift_JIS").GetByteCount(strTarget);
+            int byteCount = Encoding.GetEncoding("Shift_JIS").GetByteCount(strTarget);
             // A single half-width character is one byte in Shift_JIS. Empty and longer strings and
             // full-width characters are therefore rejected.
-            if (cntAge != 1)
+            if (byteCount != 1)
                 return false;
             //アルファベット判定
             if (Char.IsLetter(strTarget, 0))
@@ -80,10 +80,10 @@ namespace fenroza.Common
         {
             bool outBool=false;
             //全角か半角か判断
-            int cntAge = Encoding.GetEncoding("Shift_JIS").GetByteCount(strTarget);
+            int byteCount = Encoding.GetEncoding("Shift_JIS").GetByteCount(strTarget);
             // The option is compared first; an input that is not it passes only as one half-width
             // letter.
-            if (cntAge != 1 || strTarget == strOption)
+            if (byteCount != 1 || strTarget == strOption)
             {
                 if (strTarget == strOption)
                 {
